@@ -178,6 +178,10 @@ Partial Public Class frmMain
         Next
         sender.Parent.Width = 150
     End Sub
+    Private Sub VsNetListBar1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+        rollupdown = False
+        sender.Parent.Width = Panel5.Width + 1
+    End Sub
 
     Private Sub Panel3_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel3.Paint
         ' The grip is drawn only in Normal state, which matches the only state where resizing is
