@@ -119,7 +119,7 @@ Public Class newsik
         'Add any initialization after the InitializeComponent() call
         Me.kanal.Text = kanal
         Me.tit.Text = tit
-        Me.desc.Text = desc
+        Me.desc.Text = IIf(_Shared.configListy("common:newswindow:description"), desc, "")
         Me.tit.Tag = link
     End Sub
 
@@ -127,7 +127,7 @@ Public Class newsik
         'ustaw pozycjê
         Me.Location = New System.Drawing.Point(Windows.Forms.Screen.PrimaryScreen.WorkingArea.Right - Me.Width - 5, Windows.Forms.Screen.PrimaryScreen.WorkingArea.Bottom - Me.Height - 5)
 
-        Me.TopLevel = _Shared.configListy("common:newswindow:alwaysontop")
+        Me.TopMost = _Shared.configListy("common:newswindow:alwaysontop")
         Me.Opacity = 0
 
         Me.Show()
@@ -143,7 +143,7 @@ Public Class newsik
             Application.DoEvents()
             System.Threading.Thread.Sleep(30)
         Next
-        Me.Opacity = _Shared.configListy("common:newswindow:semitransparence")
+        Me.Opacity = _Shared.configListy("common:newswindow:semitransparence") * 0.01
         Me.ttime = _Shared.configListy("common:newswindow:autodisappearancetime")
         ' The timer starts only after the fade loop ends, so the auto-close count begins once the
         ' window is shown.

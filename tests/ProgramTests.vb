@@ -1,10 +1,11 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Class ProgramTests
+    Inherits TestSmerfetki
 
     <Fact>
     Public Sub StartReadsConfigBuildsListBarAndShowsWelcomePage()
-        NowyStart(Kanal("Zeta", Feed("z.xml", "Z")) & Kanal("Alfa", Feed("a.xml", "A")) & Kanal("Wyłączony", "x.xml", False),
+        Konfiguracja(Kanal("Zeta", Feed("z.xml", "Z")) & Kanal("Alfa", Feed("a.xml", "A")) & Kanal("Wyłączony", "x.xml", False),
                   "common:mainwindow:semitransparence=80", "common:mainwindow:width=300", "common:mainwindow:x=40", "common:mainwindow:y=30")
         Dim frm As frmMain = Uruchom()
         Dim pozycje = frm.VsNetListBar1.Groups(0).Items
@@ -14,7 +15,6 @@ Public Class ProgramTests
         Assert.True(frm.NotifyIcon1.Visible)
         Assert.Equal(New Rectangle(40, 30, 300, 450), frm.Bounds)
         Assert.Equal(0.8, frm.Opacity, 2)
-        Zamknij(frm)
     End Sub
 
 End Class

@@ -1,0 +1,113 @@
+Imports System.Net
+
+Public Class KanalyTests
+    Inherits TestSmerfetki
+
+    ' The feed that a local http server hands out; a test changes it between two updates.
+    Private Class Serwer
+        Implements IDisposable
+        Private ReadOnly listener As New HttpListener
+        Public Tresc As String
+        Public ReadOnly Adres As String
+
+        Public Sub New()
+            Dim wolny As New Sockets.TcpListener(IPAddress.Loopback, 0)
+            wolny.Start()
+            Adres = "http://localhost:" & CType(wolny.LocalEndpoint, IPEndPoint).Port & "/feed.xml"
+            wolny.Stop()
+            listener.Prefixes.Add(Adres.Replace("feed.xml", ""))
+            listener.Start()
+            listener.BeginGetContext(AddressOf Odpowiedz, Nothing)
+        End Sub
+
+        Private Sub Odpowiedz(ByVal wynik As IAsyncResult)
+            If Not listener.IsListening Then Return
+            Dim ctx As HttpListenerContext = listener.EndGetContext(wynik)
+            listener.BeginGetContext(AddressOf Odpowiedz, Nothing)
+            Dim dane() As Byte = Text.Encoding.UTF8.GetBytes(Tresc)
+            ctx.Response.ContentType = "text/xml"
+            ctx.Response.OutputStream.Write(dane, 0, dane.Length)
+            ctx.Response.Close()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            listener.Close()
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub ClickOnChannelShowsItsPageAndZoomIsApplied()
+        Konfiguracja(Kanal("Lokalny", Feed("l.xml", "Kanał lokalny", "Pierwsza|http://example.com/1|Opis pierwszej", "Druga|http://example.com/2")))
+        Dim frm As frmMain = Uruchom()
+        KliknijWiersz(frm, 1)
+        Assert.Contains("Kanał lokalny", frm.Ekranik.Text)
+        Assert.Contains("Pierwsza", frm.Ekranik.Text)
+        Assert.Contains("Opis pierwszej", frm.Ekranik.Text)
+        Assert.Equal(IO.Path.GetFullPath("l.xml"), AktualnyKanal)
+
+        Dim przed As Single = frm.Ekranik.Font.Size
+        KliknijWiersz(frm, 2)  ' the "Zoom" header
+        KliknijWiersz(frm, 3)  ' "150%"
+        Assert.Equal("150%", configListy("common:channelzoom"))
+        Assert.Equal(przed * 1.5, frm.Ekranik.Font.Size, 1)
+        KliknijWiersz(frm, 0)  ' "Kanały" again, then the channel: the zoom stays
+        KliknijWiersz(frm, 1)
+        Assert.Equal("150%", frm.Ekranik.Document.body.all("wszystko").style.zoom)
+    End Sub
+
+    <Fact>
+    Public Sub UnreadableChannelLeavesThePageAsItIs()
+        Konfiguracja(Kanal("Brak", "brak.xml"))
+        Dim frm As frmMain = Uruchom()
+        KliknijWiersz(frm, 1)
+        Assert.Contains("Witaj w Smerfetce", frm.Ekranik.Text)
+        Assert.False(CzytajRSS("brak.xml"))
+    End Sub
+
+    <Fact>
+    Public Sub BackgroundUpdateRewritesTheShownHttpChannelAndPopsUpItsNews()
+        Using serwer As New Serwer
+            serwer.Tresc = IO.File.ReadAllText(Feed("f.xml", "Serwowany", "Stara|http://example.com/s"))
+            Konfiguracja(Kanal("Serwowany kanał", serwer.Adres), "common:mainwindow:activechannel=" & serwer.Adres,
+                      "common:newswindow:show=True", "common:newswindow:description=True", "common:newswindow:semitransparence=80",
+                      "common:newswindow:autodisappearance=True", "common:newswindow:autodisappearancetime=2")
+            Dim frm As frmMain = Uruchom()
+            Czekaj(Function() frm.Ekranik.Text.Contains("Stara"))
+            Assert.Contains("Stara", frm.Ekranik.Text)
+
+            serwer.Tresc = IO.File.ReadAllText(Feed("f.xml", "Serwowany", "Nowa|http://example.com/n|Opis nowej", "Stara|http://example.com/s"))
+            configListy("channels:actualizeinterval") = 0
+            Czekaj(Function() frm.AnimTimer.Enabled)
+            configListy("channels:actualizeinterval") = 100
+            Assert.True(frm.AnimTimer.Enabled)
+            Dim okienko As newsik = Nothing
+            Czekaj(Function()
+                       okienko = Application.OpenForms.OfType(Of newsik)().FirstOrDefault()
+                       Return okienko IsNot Nothing AndAlso okienko.Opacity >= 0.8
+                   End Function)
+            Assert.False(frm.AnimTimer.Enabled)
+            Assert.Contains("Nowa", frm.Ekranik.Text)
+            Assert.Equal("Serwowany kanał", okienko.kanal.Text)
+            Assert.Equal("Nowa", okienko.tit.Text)
+            Assert.Equal("Opis nowej", okienko.desc.Text)
+            Assert.Equal(0.8, okienko.Opacity, 2)
+            Assert.False(okienko.TopMost)
+            Czekaj(Function() okienko.IsDisposed, 5)
+            Assert.True(okienko.IsDisposed)
+            End Using
+    End Sub
+
+    <Fact>
+    Public Sub PageLinkCallsOpenLocOfTheMainWindowWhichOpensIt()
+        Dim plik As String = Skrypt()
+        Konfiguracja(Kanal("Lokalny", Feed("l.xml", "Kanał", "Wiadomość|" & plik)))
+        Dim frm As frmMain = Uruchom()
+        KliknijWiersz(frm, 1)
+        Dim link As String = Text.RegularExpressions.Regex.Match(Strony(AktualnyKanal), "href='([^']*)' onclick='window.opener.OpenLoc\(this.href\)").Groups(1).Value
+        Assert.Equal(plik, link)
+        frm.Ekranik.Document.parentWindow.opener.OpenLoc(link)
+        Czekaj(Function() IO.File.Exists("otwarty"))
+        Assert.True(IO.File.Exists("otwarty"))
+    End Sub
+
+End Class
