@@ -65,8 +65,8 @@ Partial Public Class frmMain
         Me.Left = Math.Min(configListy("common:mainwindow:x"), Screen.PrimaryScreen.WorkingArea.Right - Width)
         Me.Top = Math.Min(configListy("common:mainwindow:y"), Screen.PrimaryScreen.WorkingArea.Bottom - Height)
 
-        tr.Start()
         tr.IsBackground = True
+        tr.Start()
         Ekranik.Document.write(ResText("Smerfetka", "powitanie.html").Replace("%styl%", ResText("Smerfetka", "styl.css")))
         Ekranik.Select()
         Ekranik.Document.parentWindow.opener = Me
@@ -246,8 +246,8 @@ Partial Public Class frmMain
                 If Not (tr.ThreadState = Threading.ThreadState.Running Or tr.ThreadState = Threading.ThreadState.WaitSleepJoin) Then
                     If tr.ThreadState = Threading.ThreadState.Stopped Then tr = New Threading.Thread(AddressOf WatekAktualizacji)
                     CV = 0
-                    tr.Start()
                     tr.IsBackground = True
+                    tr.Start()
                     Me.AnimTimer.Start()
                 End If
             Catch ex As Exception

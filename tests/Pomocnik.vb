@@ -10,6 +10,10 @@ Public MustInherit Class TestSmerfetki
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "smerfetka-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(folder)
         Environment.CurrentDirectory = folder
+        NowyProces()
+    End Sub
+
+    Public Shared Sub NowyProces()
         configListy.Clear()
         KanalyWlasciwosci.Clear()
         Kanaly.Clear()
@@ -105,5 +109,17 @@ Public MustInherit Class TestSmerfetki
     ' header, each row 20 pixels high.
     Public Shared Sub KliknijWiersz(ByVal frm As frmMain, ByVal wiersz As Integer)
         Zdarzenie(frm.VsNetListBar1, "MouseDown", Mysz(5, wiersz * 20 + 5))
+    End Sub
+
+    ' Once a window of this type is shown (a modal one too), hands it to the action.
+    Public Shared Sub WOknie(ByVal typ As String, ByVal akcja As Action(Of Form))
+        Dim zegar As New Timer With {.Interval = 50}
+        AddHandler zegar.Tick, Sub()
+                                   Dim okno As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = typ AndAlso f.Visible)
+                                   If okno Is Nothing Then Return
+                                   zegar.Dispose()
+                                   akcja(okno)
+                               End Sub
+        zegar.Start()
     End Sub
 End Class
