@@ -110,4 +110,64 @@ Public Class KanalyTests
         Assert.True(IO.File.Exists("otwarty"))
     End Sub
 
+    <Fact>
+    Public Sub ChannelPageHoldsTitleImageItemsAndDescriptions()
+        Dim doc As New Xml.XmlDocument
+        doc.LoadXml("<rss><channel><title>Tytuł</title><link>l</link><description>d</description>" &
+                    "<image><url>http://example.com/i.png</url><title>Obrazek</title><link>http://example.com/</link><width>300</width><height>x</height></image>" &
+                    "<item><title>Z opisem</title><link>http://example.com/1</link><description>Opis</description></item>" &
+                    "<item><title>Bez opisu</title><link>http://example.com/2</link></item></channel></rss>")
+        Dim strona As String = SkladajKanal(GetChanFromDoc(doc), GetCodePage(doc))
+        Assert.Contains("<div id='wszystko'>", strona)
+        Assert.Contains("<p class='naglowek'>Tytuł</p>", strona)
+        Assert.Contains("Obrazek<br><a link='http://example.com/' title=''><image src='http://example.com/i.png' width='144' height='31'>", strona)
+        Assert.Contains("href='http://example.com/1' onclick='window.opener.OpenLoc(this.href); return false;'>Z opisem</a> <font class='wiecej'><a href='javascript:ShowHideNode(OpisID1)'>", strona)
+        Assert.Contains("<tr id='OpisID1' style='visibility:hidden; position:absolute'><td width='0'></td><td class='opis'>Opis</td>", strona)
+        Assert.Contains(">Bez opisu</a></td>", strona)
+        Assert.Contains("function ShowHideNode(node)", strona)
+        doc.LoadXml("<rss><channel><link>l</link><description>d</description></channel></rss>")
+        Assert.Equal("", SkladajKanal(GetChanFromDoc(doc), ""))
+    End Sub
+
+    <Fact>
+    Public Sub NewsAreQueuedOnlyWithNewsWindowsOnAndOnlyOnce()
+        Konfiguracja(Kanal("K", "k.xml"))
+        CreateConfigList()
+        ReadConfigFile()
+        Dim doc As New Xml.XmlDocument
+        doc.LoadXml("<rss><channel><item><title>T</title><link>http://example.com/</link></item></channel></rss>")
+        Aktualizuj("k.xml", GetChanFromDoc(doc))
+        Assert.Empty(DoAktualizacji)
+        configListy("common:newswindow:show") = True
+        Aktualizuj("k.xml", GetChanFromDoc(doc))
+        Aktualizuj("k.xml", GetChanFromDoc(doc))
+        Assert.Equal({"K", "T", "", "http://example.com/", "0"}, DirectCast(DoAktualizacji.Item(0), String()))
+        Assert.Equal(1, DoAktualizacji.Count)
+    End Sub
+
+    <Fact>
+    Public Sub NewsWindowMovesByItsLabelAndClosesOnXOrOnItsTitle()
+        Konfiguracja("", "common:newswindow:alwaysontop=True", "common:newswindow:semitransparence=20")
+        CreateConfigList()
+        ReadConfigFile()
+        Dim okienko As New newsik("Kanał", "Tytuł", "Opis", Skrypt())
+        okienko.Show()
+        Assert.True(okienko.TopMost)
+        Assert.Equal(0.2, okienko.Opacity, 2)
+        Assert.Equal("", okienko.desc.Text)
+        Dim miejsce As Point = okienko.Location
+        Zdarzenie(okienko.kanal, "MouseDown", Mysz(5, 5))
+        Zdarzenie(okienko.kanal, "MouseMove", Mysz(15, 25))
+        Assert.Equal(New Point(miejsce.X + 10, miejsce.Y + 20), okienko.Location)
+        Zdarzenie(okienko.tit, "LinkClicked", New LinkLabelLinkClickedEventArgs(okienko.tit.Links(0)))
+        Assert.True(okienko.IsDisposed)
+        Czekaj(Function() IO.File.Exists("otwarty"), 1)
+        Assert.False(IO.File.Exists("otwarty"))  ' only http(s) links are opened
+
+        okienko = New newsik("Kanał", "Tytuł", "Opis", "http://example.com/")
+        okienko.Show()
+        okienko.Button1.PerformClick()
+        Assert.True(okienko.IsDisposed)
+    End Sub
+
 End Class
