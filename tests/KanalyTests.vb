@@ -36,7 +36,7 @@ Public Class KanalyTests
     End Class
 
     <Fact>
-    Public Sub ClickOnChannelShowsItsPageAndZoomIsApplied()
+    Public Sub ClickOnChannelShowsItsPage()
         Konfiguracja(Kanal("Lokalny", Feed("l.xml", "Kanał lokalny", "Pierwsza|http://example.com/1|Opis pierwszej", "Druga|http://example.com/2")))
         Dim frm As frmMain = Uruchom()
         KliknijWiersz(frm, 1)
@@ -44,13 +44,18 @@ Public Class KanalyTests
         Assert.Contains("Pierwsza", frm.Ekranik.Text)
         Assert.Contains("Opis pierwszej", frm.Ekranik.Text)
         Assert.Equal(IO.Path.GetFullPath("l.xml"), AktualnyKanal)
+    End Sub
 
+    <Fact>
+    Public Sub ClickOnZoomZoomsThePageAndTheZoomIsKept()
+        Konfiguracja(Kanal("Lokalny", Feed("l.xml", "Kanał lokalny", "Pierwsza|http://example.com/1")))
+        Dim frm As frmMain = Uruchom()
         Dim przed As Single = frm.Ekranik.Font.Size
         KliknijWiersz(frm, 2)  ' the "Zoom" header
         KliknijWiersz(frm, 3)  ' "150%"
         Assert.Equal("150%", configListy("common:channelzoom"))
         Assert.Equal(przed * 1.5, frm.Ekranik.Font.Size, 1)
-        KliknijWiersz(frm, 0)  ' "Kanały" again, then the channel: the zoom stays
+        KliknijWiersz(frm, 0)  ' "Kanały" again, then the channel: its new page keeps the zoom
         KliknijWiersz(frm, 1)
         Assert.Equal("150%", frm.Ekranik.Document.body.all("wszystko").style.zoom)
     End Sub

@@ -90,12 +90,6 @@ Public MustInherit Class TestSmerfetki
         Loop
     End Sub
 
-    Public Shared Sub Zamknij(ByVal frm As frmMain)
-        CzekajNaAktualizacje(frm)
-        frm.Close()
-        frm.Dispose()
-    End Sub
-
     ' Raises a protected On... event method, as the user's mouse would.
     Public Shared Sub Zdarzenie(ByVal cel As Object, ByVal nazwa As String, ByVal e As EventArgs)
         cel.GetType().GetMethod("On" & nazwa, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {e.GetType()}, Nothing).Invoke(cel, New Object() {e})
