@@ -22,6 +22,7 @@ Partial Public Class frmMain
 
         'Add any initialization after the InitializeComponent() call
         AddHandler VsNetListBar1.MouseLeave, AddressOf VsNetListBar1_MouseLeave
+        components.Add(NotifyIcon1)
     End Sub
 
     Private mp As New Point, ws As Size, mp2 As Point, mmove As Boolean

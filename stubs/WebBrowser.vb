@@ -56,6 +56,7 @@ Namespace AxSHDocVw
             Dim zoom As WebElement = doc.all("wszystko")
             Dim scale As Double = If(zoom Is Nothing OrElse Val(zoom.zoom) <= 0, 1, Val(zoom.zoom) / 100)
             Font = New Font(baseFont.FontFamily, CSng(baseFont.Size * scale), baseFont.Style)
+            If Parent IsNot Nothing Then Parent.PerformLayout()
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit

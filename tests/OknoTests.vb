@@ -11,6 +11,7 @@ Public Class OknoTests
         Assert.Equal(New Point(start.X + 20, start.Y + 10), frm.Location)
         Assert.Equal(frm.Left, configListy("common:mainwindow:x"))
 
+        Assert.True(frm.Ekranik.Bottom <= frm.Panel3.Top)
         Dim rozmiar As Size = frm.Size
         Cursor.Position = New Point(500, 500)
         Zdarzenie(frm.Panel3, "MouseDown", Mysz(frm.Panel3.Width - 5, 5))
@@ -31,6 +32,7 @@ Public Class OknoTests
         Assert.True(frm.Visible)
         Zdarzenie(frm.NotifyIcon1, "MouseDown", Mysz(0, 0))
         Assert.False(frm.Visible)
+        Zdarzenie(frm.NotifyIcon1, "MouseDown", Mysz(0, 0, MouseButtons.Right))
         frm.MenuItem1.PerformClick()
         Assert.True(frm.Visible)
 
