@@ -183,14 +183,14 @@ Module _Shared
         For Each ke In KanalyWlasciwosci
             If CType(ke.Value, Kanal).Aktywny Then
                 CzytajRSS(CStr(ke.Key))
-                If AktualnyKanal = ke.Key Then
+                If AktualnyKanal = ke.Key AndAlso Kanaly(ke.Key) IsNot Nothing Then
                     Ekranik.Document.close()
                     Ekranik.Document.write(SkladajKanal(GetChanFromDoc(CType(Kanaly(ke.Key), Xml.XmlDocument)), GetCodePage(CType(Kanaly(ke.Key), Xml.XmlDocument))))
                     Ekranik.Document.body.all("wszystko").style.zoom = CStr(configListy("common:channelzoom"))
                 End If
             End If
-            notFirstTime = True
         Next
+        notFirstTime = True
     End Sub
 
 #Region "Funkcje XML'owy"
@@ -223,6 +223,7 @@ Module _Shared
         Else : kod = System.Text.Encoding.Unicode.HeaderName
         End If
         Dim chan As Xml.XmlNode = doc.DocumentElement("channel")
+        If chan Is Nothing Then Return False
         If Not Kanaly.ContainsKey(loc) Then
             Kanaly.Add(loc, doc)
         Else
@@ -232,7 +233,7 @@ Module _Shared
             Dim byte1 As Byte() = System.Text.Encoding.Convert(System.Text.Encoding.Unicode, System.Text.Encoding.GetEncoding("iso-8859-2"), System.Text.Encoding.Unicode.GetBytes(s1))
             Dim byte2 As Byte() = System.Text.Encoding.Convert(System.Text.Encoding.Unicode, System.Text.Encoding.GetEncoding("iso-8859-2"), System.Text.Encoding.Unicode.GetBytes(s2))
 
-            If System.Text.Encoding.UTF8.GetString(byte1) <> System.Text.Encoding.UTF8.GetString(byte2) Then
+            If System.Text.Encoding.GetEncoding("iso-8859-2").GetString(byte1) <> System.Text.Encoding.GetEncoding("iso-8859-2").GetString(byte2) Then
                 Aktualizuj(loc, chan)
                 Kanaly(loc) = doc
             End If
@@ -321,7 +322,7 @@ Module _Shared
 
         Dim title, link, desc As String
         Try
-            title = node.SelectSingleNode("title").InnerXml
+            title = node.SelectSingleNode("title").InnerText
             link = node.SelectSingleNode("link").InnerXml
             desc = node.SelectSingleNode("description").InnerXml
         Catch
@@ -359,7 +360,7 @@ Module _Shared
 
         If Not image.InnerXml = "" Then
             Dim imgheight, imglink, imgdesc, imgtitle As String
-            Dim urlnode As Xml.XmlNode = image.SelectSingleNode("url")
+            Dim urlnode As Xml.XmlNode = HimOrNew(image.SelectSingleNode("url"))
             Dim img_url As String = urlnode.InnerText
             imgtitle = HimOrNew(image.SelectSingleNode("title"), "Brak tutułu obrazka - Niezgodność ze specyfikacją").InnerText
             imglink = HimOrNew(image.SelectSingleNode("link"), "about:blank").InnerText
@@ -371,7 +372,7 @@ Module _Shared
             If Not IsNumeric(imgheight) Or imgheight = "" Then imgheight = "31"
             imgwidth = Convert.ToString(Math.Min(144, Convert.ToInt32(imgwidth)))
             imgheight = Convert.ToString(Math.Min(400, Convert.ToInt32(imgheight)))
-            imagehtml = ResText("Smerfetka", "img.html").Replace("%image_link%", imglink).Replace("%image_description%", imgdesc).Replace("%image_url%", img_url).Replace("%image_width%", imgwidth).Replace("%image_height%", imgheight).Replace("%image_title%", imgtitle)
+            imagehtml = ResText("Smerfetka", "img.html").Replace("%image_link%", Net.WebUtility.HtmlEncode(imglink)).Replace("%image_description%", Net.WebUtility.HtmlEncode(imgdesc)).Replace("%image_url%", Net.WebUtility.HtmlEncode(img_url)).Replace("%image_width%", imgwidth).Replace("%image_height%", imgheight).Replace("%image_title%", Net.WebUtility.HtmlEncode(imgtitle))
         End If
         tr = ResText("Smerfetka", "tr.html")
         For Each X As Xml.XmlNode In node.SelectNodes("item")
@@ -397,11 +398,11 @@ Module _Shared
 
 
                 If opis = "" Then plus = ""
-                Codedcontent &= tr.Replace("%temat%", temat).Replace("%plus%", plus).Replace("%opis%", opis).Replace("%identyfikator%", "OpisID" & Counter).Replace("%link%", adres)
+                Codedcontent &= tr.Replace("%temat%", Net.WebUtility.HtmlEncode(temat)).Replace("%plus%", plus).Replace("%opis%", Net.WebUtility.HtmlEncode(opis)).Replace("%identyfikator%", "OpisID" & Counter).Replace("%link%", Net.WebUtility.HtmlEncode(adres))
             End If
         Next
 
-        Return ResText("Smerfetka", "kanal.html").Replace("%styl%", ResText("Smerfetka", "styl.css")).Replace("%image%", imagehtml).Replace("%zawartosc%", Codedcontent).Replace("%page_title%", title)
+        Return ResText("Smerfetka", "kanal.html").Replace("%styl%", ResText("Smerfetka", "styl.css")).Replace("%image%", imagehtml).Replace("%zawartosc%", Codedcontent).Replace("%page_title%", Net.WebUtility.HtmlEncode(title))
     End Function
 
     ' jako ze nie chcialo mi sie pisac nie kombinuj!!!!!!!!! ;*;*

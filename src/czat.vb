@@ -185,21 +185,27 @@ End Enum
         If Me.BorderStyle = Windows.Forms.BorderStyle.FixedSingle Then
             ' DrawRectangle's pen reaches one pixel past the given width and height. Drawing to
             ' Width - 1 and Height - 1 keeps the right and bottom edges inside the control.
-            g.DrawRectangle(New System.Drawing.Pen(bc), New System.Drawing.Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+            Using p As New System.Drawing.Pen(bc)
+                g.DrawRectangle(p, New System.Drawing.Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+            End Using
         End If
         fsize = g.MeasureString(Me.Text, Me.Font, Me.Size)
         ' The \ operator works on whole numbers, so the text starts on a whole pixel. For example,
         ' Width 100, text 60 wide and TextOffset (2, 0) give x = 40 \ 2 + 2 = 22.
-        g.DrawString(Me.Text, Me.Font, New System.Drawing.SolidBrush(MyBase.ForeColor), _
+        Using b As New System.Drawing.SolidBrush(MyBase.ForeColor)
+            g.DrawString(Me.Text, Me.Font, b, _
                                                             CType((Width - fsize.Width) \ 2 + Me.offs.X, Single), _
                                                             CType((Height - fsize.Height) \ 2 + Me.offs.Y, Single))
+        End Using
     End Sub
 
     Private Sub flatbutton_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseEnter
         hover = state.hover
         ' This paints at once through a new Graphics and passes Nothing as the clip rectangle. The
         ' Paint handler must therefore never read e.ClipRectangle.
-        Me.InvokePaint(Me, New System.Windows.Forms.PaintEventArgs(Me.CreateGraphics, Nothing))
+        Using g As System.Drawing.Graphics = Me.CreateGraphics
+            Me.InvokePaint(Me, New System.Windows.Forms.PaintEventArgs(g, Nothing))
+        End Using
     End Sub
 
     Private Sub flatbutton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseLeave
@@ -208,13 +214,17 @@ End Enum
         ' closes the form. Painting is skipped then, and meDisposed covers the time after
         ' Disposing has finished.
         If Not Me.Disposing AndAlso Not Me.meDisposed Then
-            Me.InvokePaint(Me, New System.Windows.Forms.PaintEventArgs(Me.CreateGraphics, Nothing))
+            Using g As System.Drawing.Graphics = Me.CreateGraphics
+                Me.InvokePaint(Me, New System.Windows.Forms.PaintEventArgs(g, Nothing))
+            End Using
         End If
     End Sub
 
     Private Sub flatbutton_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
         hover = state.down
-        Me.InvokePaint(Me, New System.Windows.Forms.PaintEventArgs(Me.CreateGraphics, Nothing))
+        Using g As System.Drawing.Graphics = Me.CreateGraphics
+            Me.InvokePaint(Me, New System.Windows.Forms.PaintEventArgs(g, Nothing))
+        End Using
     End Sub
 
     Private Sub flatbutton_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseUp
@@ -222,7 +232,9 @@ End Enum
         ' the control. Hover returns only on the next MouseEnter.
         hover = state.default
         If Not Me.Disposing AndAlso Not Me.meDisposed Then
-            Me.InvokePaint(Me, New System.Windows.Forms.PaintEventArgs(Me.CreateGraphics, Nothing))
+            Using g As System.Drawing.Graphics = Me.CreateGraphics
+                Me.InvokePaint(Me, New System.Windows.Forms.PaintEventArgs(g, Nothing))
+            End Using
         End If
     End Sub
 
@@ -268,7 +280,9 @@ Public Class LabelzBorder
 
     Private Sub PanelzBorder_Paint(ByVal sender As Object, ByVal e As Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         If Me.BorderStyle = Windows.Forms.BorderStyle.FixedSingle Then
-            e.Graphics.DrawRectangle(New System.Drawing.Pen(Me.bc), New System.Drawing.Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+            Using p As New System.Drawing.Pen(Me.bc)
+                e.Graphics.DrawRectangle(p, New System.Drawing.Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+            End Using
         End If
     End Sub
 
@@ -305,7 +319,9 @@ Public Class PanelzBorder
 
     Private Sub PanelzBorder_Paint(ByVal sender As Object, ByVal e As Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         If Me.BorderStyle = Windows.Forms.BorderStyle.FixedSingle Then
-            e.Graphics.DrawRectangle(New System.Drawing.Pen(Me.bc), New System.Drawing.Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+            Using p As New System.Drawing.Pen(Me.bc)
+                e.Graphics.DrawRectangle(p, New System.Drawing.Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+            End Using
         End If
     End Sub
 

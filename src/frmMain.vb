@@ -189,21 +189,24 @@ Partial Public Class frmMain
         ' allowed.
         If WindowState <> FormWindowState.Normal Then Exit Sub
         e.Graphics.Clear(Panel3.BackColor)
-        Dim windowsb As New SolidBrush(BackColor)
+        Using windowsb As New SolidBrush(BackColor), pioro As New Pen(BackColor)
 
-        e.Graphics.FillPolygon( _
-            windowsb, _
-            New Point() {New Point(Panel3.Width - 6, Panel3.Height - 1), _
-                         New Point(Panel3.Width - 1, Panel3.Height - 6), _
-                         New Point(Panel3.Width - 1, Panel3.Height - 1)})
-        e.Graphics.DrawLine( _
-            New Pen(windowsb.Color), _
-        Panel3.Width - 9, Panel3.Height - 1, Panel3.Width - 1, Panel3.Height - 9)
+            e.Graphics.FillPolygon( _
+                windowsb, _
+                New Point() {New Point(Panel3.Width - 6, Panel3.Height - 1), _
+                             New Point(Panel3.Width - 1, Panel3.Height - 6), _
+                             New Point(Panel3.Width - 1, Panel3.Height - 1)})
+            e.Graphics.DrawLine( _
+                pioro, _
+            Panel3.Width - 9, Panel3.Height - 1, Panel3.Width - 1, Panel3.Height - 9)
+        End Using
 
     End Sub
 
     Private Sub Panel3_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel3.Resize
-        Me.Panel3_Paint(sender, New PaintEventArgs(Panel3.CreateGraphics, Nothing))
+        Using g As Graphics = Panel3.CreateGraphics
+            Me.Panel3_Paint(sender, New PaintEventArgs(g, Nothing))
+        End Using
     End Sub
 
 
@@ -244,8 +247,8 @@ Partial Public Class frmMain
                 ' A run starts only when no update is in progress. A stopped thread cannot be
                 ' restarted, so a new one is made. CV resets only when a run starts, so a busy
                 ' thread is checked again on every tick.
-                If Not (tr.ThreadState = Threading.ThreadState.Running Or tr.ThreadState = Threading.ThreadState.WaitSleepJoin) Then
-                    If tr.ThreadState = Threading.ThreadState.Stopped Then tr = New Threading.Thread(AddressOf WatekAktualizacji)
+                If Not tr.IsAlive Then
+                    If (tr.ThreadState And Threading.ThreadState.Stopped) = Threading.ThreadState.Stopped Then tr = New Threading.Thread(AddressOf WatekAktualizacji)
                     CV = 0
                     tr.IsBackground = True
                     tr.Start()
@@ -334,7 +337,7 @@ Partial Public Class frmMain
         If i = Me.ImageList1.Images.Count - 1 Then i = 0
         ' Once the update thread is no longer running, the animation stops and pending items pop
         ' up.
-        If tr.ThreadState = Threading.ThreadState.Aborted Or tr.ThreadState = Threading.ThreadState.Stopped Or tr.ThreadState = Threading.ThreadState.Unstarted Then
+        If Not tr.IsAlive Then
             mainform.NotifyIcon1.Icon = System.Drawing.Icon.FromHandle(DirectCast(mainform.ImageList1.Images.Item(mainform.ImageList1.Images.Count - 1), System.Drawing.Bitmap).GetHicon())
             mainform.AnimTimer.Stop()
             For Each itm As String() In DoAktualizacji

@@ -11,8 +11,10 @@ Public Class newsik
         Dim si As Drawing.SizeF
 
         'ustawienie wysokoœci kontrolki
+        Dim sf As New Drawing.StringFormat(Drawing.StringFormatFlags.DisplayFormatControl)
         desc.Height = CType(g.MeasureString(s, desc.Font, New Drawing.SizeF(desc.Width, Single.MaxValue), _
-            New Drawing.StringFormat(Drawing.StringFormatFlags.DisplayFormatControl)).Height, Integer)
+            sf).Height, Integer)
+        g.Dispose() : sf.Dispose()
 
         'zmiana wysokoœci okna
         Me.Height = desc.Top + desc.Height + 5
@@ -33,14 +35,16 @@ Public Class newsik
         Dim si As Drawing.SizeF
 
         'ustawienie wysokoœci kontrolki
+        Dim sf As New Drawing.StringFormat(Drawing.StringFormatFlags.DisplayFormatControl)
         si = g.MeasureString(s, CType(sender, Control).Font, New Drawing.SizeF(CType(sender, Control).Width, Single.MaxValue), _
-            New Drawing.StringFormat(Drawing.StringFormatFlags.DisplayFormatControl))
+            sf)
+        g.Dispose() : sf.Dispose()
         ' The title takes its wrapped height, and desc moves 5 pixels below it. For example, title
         ' top 24 and height 30 give desc.Top = 59.
         CType(sender, Control).Height = CType(si.Height(), Integer)
         Me.desc.Top = CType(sender, Control).Top + CType(sender, Control).Height + 5
         'zmiana wysokoœci okna 
-        Me.Height = Me.desc.Top + CType(DirectCast(sender, Control).Height, Integer) + 5
+        Me.Height = Me.desc.Top + Me.desc.Height + 5
 
     End Sub
 
@@ -57,7 +61,9 @@ Public Class newsik
     End Property
 
     Private Sub newsik_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        e.Graphics.DrawRectangle(New Pen(bc), New Rectangle(0, 0, Me.Width() - 1, Me.Height - 1))
+        Using p As New Pen(bc)
+            e.Graphics.DrawRectangle(p, New Rectangle(0, 0, Me.Width() - 1, Me.Height - 1))
+        End Using
 
         Dim sSize As Drawing.SizeF
         sSize = e.Graphics.MeasureString(Me.kanal.Text, Me.kanal.Font)
@@ -74,18 +80,18 @@ Public Class newsik
         P5 = New Point(1, Me.kanal.Height + Me.kanal.Top)
 
         Dim myPoints() As Point = {P1, P2, P3, P4, P5}
-        e.Graphics.FillPolygon(New SolidBrush(Color.Gold), myPoints)
+        e.Graphics.FillPolygon(Brushes.Gold, myPoints)
 
 
         ' This continues the gold band from the top of the slant to the right border. With the
         ' numbers above it is x 80 onwards, y 1, height 9.
-        e.Graphics.FillRectangle(New SolidBrush(Color.Gold), CInt(sSize.Width + 12 + Me.kanal.Left), 1, CInt(Me.Width - (sSize.Width + 12 + Me.kanal.Left) - 1), CInt(Me.kanal.Height + Me.kanal.Top - 12))
+        e.Graphics.FillRectangle(Brushes.Gold, CInt(sSize.Width + 12 + Me.kanal.Left), 1, CInt(Me.Width - (sSize.Width + 12 + Me.kanal.Left) - 1), CInt(Me.kanal.Height + Me.kanal.Top - 12))
 
     End Sub
 
     Private Sub tit_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles tit.LinkClicked
         Dim proc As New Process
-        Dim link As String = Me.tit.Tag.ToString
+        Dim link As String = Convert.ToString(Me.tit.Tag)
         ' Only http and https links are opened. The window closes whether or not a link was
         ' opened.
         If link.StartsWith("http://", StringComparison.OrdinalIgnoreCase) OrElse link.StartsWith("https://", StringComparison.OrdinalIgnoreCase) Then
@@ -138,7 +144,7 @@ Public Class newsik
         iss3 = Int(_Shared.configListy("common:newswindow:semitransparence") / 20)
         ' The fade takes about 20 steps of 30 ms, with DoEvents keeping the window repainting. For
         ' example, a value of 80 gives a step of 4, so opacity runs 0, 0.04 … 0.80.
-        For iss = iss To iss2 Step iss3
+        For iss = iss To iss2 Step Math.Max(iss3, 1)
             Me.Opacity = CType(iss * (1 / 100), Double)
             Application.DoEvents()
             System.Threading.Thread.Sleep(30)
@@ -185,7 +191,7 @@ Public Class newsik
     Public Shared ReadOnly Property IsWindowsXPOrAbove() As Boolean
         Get
             Dim osv As OperatingSystem = Environment.OSVersion
-            IsWindowsXPOrAbove = (osv.Platform = PlatformID.Win32NT) Or (osv.Version.CompareTo(New Version(5, 1, 0, 0)) >= 0)
+            IsWindowsXPOrAbove = (osv.Platform = PlatformID.Win32NT) And (osv.Version.CompareTo(New Version(5, 1, 0, 0)) >= 0)
         End Get
     End Property
 

@@ -8,6 +8,7 @@ Public Class KanalyTests
         Implements IDisposable
         Private ReadOnly listener As New HttpListener
         Public Tresc As String
+        Public Zwloka As Integer
         Public ReadOnly Adres As String
 
         Public Sub New()
@@ -24,6 +25,7 @@ Public Class KanalyTests
             If Not listener.IsListening Then Return
             Dim ctx As HttpListenerContext = listener.EndGetContext(wynik)
             listener.BeginGetContext(AddressOf Odpowiedz, Nothing)
+            Threading.Thread.Sleep(Zwloka)
             Dim dane() As Byte = Text.Encoding.UTF8.GetBytes(Tresc)
             ctx.Response.ContentType = "text/xml"
             ctx.Response.OutputStream.Write(dane, 0, dane.Length)
@@ -67,6 +69,11 @@ Public Class KanalyTests
         KliknijWiersz(frm, 1)
         Assert.Contains("Witaj w Smerfetce", frm.Ekranik.Text)
         Assert.False(CzytajRSS("brak.xml"))
+        AktualnyKanal = "brak.xml"  ' the shown channel can't be read: the update leaves the page as it is
+        WatekAktualizacji()
+        Assert.Contains("Witaj w Smerfetce", frm.Ekranik.Text)
+        IO.File.WriteAllText("atom.xml", "<feed xmlns='http://www.w3.org/2005/Atom'><title>Atom</title></feed>")
+        Assert.False(CzytajRSS("atom.xml"))  ' no RSS channel in it
     End Sub
 
     <Fact>
@@ -81,8 +88,17 @@ Public Class KanalyTests
             Assert.Contains("Stara", frm.Ekranik.Text)
 
             serwer.Tresc = IO.File.ReadAllText(Feed("f.xml", "Serwowany", "Nowa|http://example.com/n|Opis nowej", "Stara|http://example.com/s"))
+            serwer.Zwloka = 1000
             configListy("channels:actualizeinterval") = 0
             Czekaj(Function() frm.AnimTimer.Enabled)
+            Dim blad As String = Nothing  ' the interval elapses again while the update still runs: no second start
+            Dim zegar As Timer = WOknie("MessageBoxForm", Sub(okno)
+                                                              blad = okno.Text
+                                                              okno.Close()
+                                                          End Sub)
+            Zdarzenie(frm.Button4, "Click", EventArgs.Empty)
+            zegar.Dispose()
+            Assert.Null(blad)
             configListy("channels:actualizeinterval") = 100
             Assert.True(frm.AnimTimer.Enabled)
             Dim okienko As newsik = Nothing
@@ -121,15 +137,18 @@ Public Class KanalyTests
         doc.LoadXml("<rss><channel><title>Tytuł</title><link>l</link><description>d</description>" &
                     "<image><url>http://example.com/i.png</url><title>Obrazek</title><link>http://example.com/</link><width>300</width><height>x</height></image>" &
                     "<item><title>Z opisem</title><link>http://example.com/1</link><description>Opis</description></item>" &
-                    "<item><title>Bez opisu</title><link>http://example.com/2</link></item></channel></rss>")
+                    "<item><title>Bez opisu</title><link>http://example.com/2</link></item>" &
+                    "<item><title>&lt;b&gt;Gruby&lt;/b&gt;</title><link>http://example.com/3' onclick='x</link><description>&lt;script&gt;x()&lt;/script&gt;</description></item></channel></rss>")
         Dim strona As String = SkladajKanal(GetChanFromDoc(doc), GetCodePage(doc))
         Assert.Contains("<div id='wszystko'>", strona)
-        Assert.Contains("<p class='naglowek'>Tytuł</p>", strona)
+        Assert.Contains("<p class='naglowek'>Tytuł</p>", Net.WebUtility.HtmlDecode(strona))
         Assert.Contains("Obrazek<br><a link='http://example.com/' title=''><image src='http://example.com/i.png' width='144' height='31'>", strona)
         Assert.Contains("href='http://example.com/1' onclick='window.opener.OpenLoc(this.href); return false;'>Z opisem</a> <font class='wiecej'><a href='javascript:ShowHideNode(OpisID1)'>", strona)
         Assert.Contains("<tr id='OpisID1' style='visibility:hidden; position:absolute'><td width='0'></td><td class='opis'>Opis</td>", strona)
         Assert.Contains(">Bez opisu</a></td>", strona)
         Assert.Contains("function ShowHideNode(node)", strona)
+        Assert.Contains("href='http://example.com/3&#39; onclick=&#39;x' onclick='window.opener.OpenLoc(this.href); return false;'>&lt;b&gt;Gruby&lt;/b&gt;</a>", strona)
+        Assert.Contains("<td class='opis'>&lt;script&gt;x()&lt;/script&gt;</td>", strona)
         doc.LoadXml("<rss><channel><link>l</link><description>d</description></channel></rss>")
         Assert.Equal("", SkladajKanal(GetChanFromDoc(doc), ""))
     End Sub
@@ -152,13 +171,13 @@ Public Class KanalyTests
 
     <Fact>
     Public Sub NewsWindowMovesByItsLabelAndClosesOnXOrOnItsTitle()
-        Konfiguracja("", "common:newswindow:alwaysontop=True", "common:newswindow:semitransparence=20")
+        Konfiguracja("", "common:newswindow:alwaysontop=True", "common:newswindow:semitransparence=10")
         CreateConfigList()
         ReadConfigFile()
         Dim okienko As New newsik("Kanał", "Tytuł", "Opis", Skrypt())
         okienko.Show()
         Assert.True(okienko.TopMost)
-        Assert.Equal(0.2, okienko.Opacity, 2)
+        Assert.Equal(0.1, okienko.Opacity, 2)
         Assert.Equal("", okienko.desc.Text)
         Dim miejsce As Point = okienko.Location
         Zdarzenie(okienko.kanal, "MouseDown", Mysz(5, 5))

@@ -106,7 +106,7 @@ Public MustInherit Class TestSmerfetki
     End Sub
 
     ' Once a window of this type is shown (a modal one too), hands it to the action.
-    Public Shared Sub WOknie(ByVal typ As String, ByVal akcja As Action(Of Form))
+    Public Shared Function WOknie(ByVal typ As String, ByVal akcja As Action(Of Form)) As Timer
         Dim zegar As New Timer With {.Interval = 50}
         AddHandler zegar.Tick, Sub()
                                    Dim okno As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = typ AndAlso f.Visible)
@@ -115,5 +115,6 @@ Public MustInherit Class TestSmerfetki
                                    akcja(okno)
                                End Sub
         zegar.Start()
-    End Sub
+        Return zegar
+    End Function
 End Class
