@@ -1,5 +1,5 @@
 Module _Shared
-#Region " Variost "
+#Region " Zmienne "
     Public Structure Kanal
         Public PrzyjaznaNazwa As String
         Public Aktywny As Boolean
@@ -108,7 +108,7 @@ Module _Shared
     End Sub
 #End Region
 
-#Region "Odczyt parametrow aplikacji"
+#Region "Zapis parametrow aplikacji"
     Public Sub writeatrib(ByRef xmlwr As Xml.XmlTextWriter, ByVal name As String, ByVal value As String)
         With xmlwr
             .WriteStartElement("parameter")
@@ -149,15 +149,15 @@ Module _Shared
     Public Sub ReadConfigFile()
         Dim p As New Xml.XmlDocument
         p.Load("config.xml")
-        Dim local, adress, act As String
+        Dim adres, nazwa, act As String
         Dim n As Xml.XmlNode
 
         For Each n In p.DocumentElement("channels")
-            adress = n.Attributes("name").Value
-            local = n.Attributes("address").Value
+            nazwa = n.Attributes("name").Value
+            adres = n.Attributes("address").Value
             act = n.Attributes("active").Value
 
-            KanalyWlasciwosci.Add(local, New Kanal(adress, CType(act, Boolean)))
+            KanalyWlasciwosci.Add(adres, New Kanal(nazwa, CType(act, Boolean)))
 
         Next
         Dim m As Xml.XmlNode
@@ -243,11 +243,11 @@ Module _Shared
         Strony(loc) = (_Shared.SkladajKanal(GetChanFromDoc(Kanaly(loc)), kod)) _
         Else Strony.Add(loc, (_Shared.SkladajKanal(GetChanFromDoc(Kanaly(loc)), kod)))
 
-        If Not notFirstTime Then AddToDoAktualzacjiNiePokazuj(loc, chan)
+        If Not notFirstTime Then AddToDoAktualizacjiNiePokazuj(loc, chan)
 
         Return True
     End Function
-    Public Sub AddToDoAktualzacjiNiePokazuj(ByVal loc As String, ByRef node As Xml.XmlNode)
+    Public Sub AddToDoAktualizacjiNiePokazuj(ByVal loc As String, ByRef node As Xml.XmlNode)
         Dim itm As Xml.XmlNode = node.SelectNodes("item")(0)
 
         If Not itm Is Nothing Then
@@ -265,16 +265,16 @@ Module _Shared
     Public Sub Aktualizuj(ByVal loc As String, ByRef node As Xml.XmlNode)
         If CType(configListy("common:newswindow:show"), Boolean) = True Then
 
-            Dim chan As Xml.XmlNode = node.SelectNodes("item")(0)
+            Dim itm As Xml.XmlNode = node.SelectNodes("item")(0)
 
 
             Dim nazwa As String = CType(KanalyWlasciwosci(loc), Kanal).PrzyjaznaNazwa
 
-            If chan Is Nothing Then Exit Sub
+            If itm Is Nothing Then Exit Sub
 
-            Dim title As String = HimOrNew(chan.SelectSingleNode("title")).InnerText
-            Dim link As String = HimOrNew(chan.SelectSingleNode("link")).InnerText
-            Dim desc As String = HimOrNew(chan.SelectSingleNode("description")).InnerText
+            Dim title As String = HimOrNew(itm.SelectSingleNode("title")).InnerText
+            Dim link As String = HimOrNew(itm.SelectSingleNode("link")).InnerText
+            Dim desc As String = HimOrNew(itm.SelectSingleNode("description")).InnerText
             Dim aktualizacja As String() = {nazwa, title, desc, link, 0}
 
             Dim znaleziony As Boolean
@@ -406,7 +406,7 @@ Module _Shared
     End Function
 
     ' jako ze nie chcialo mi sie pisac nie kombinuj!!!!!!!!! ;*;*
-    <Obsolete("SklaajKanal")> Public Function SkladajKanal2(ByRef node As Xml.XmlNode, ByVal kodowanie As String) As String
+    <Obsolete("SkladajKanal")> Public Function SkladajKanal2(ByRef node As Xml.XmlNode, ByVal kodowanie As String) As String
 
         Dim title, link, desc As String
         Try

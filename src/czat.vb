@@ -13,7 +13,7 @@ Public Enum state
     down
 End Enum
 
-    Private hover As state
+    Private currentState As state
     Private meDisposed As Boolean
     Private offs As System.Drawing.Point
     ''' <summary>
@@ -158,12 +158,12 @@ End Enum
         End Set
     End Property
 
-    Private Sub PanelzBorder_Paint(ByVal sender As Object, ByVal e As Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+    Private Sub flatbutton_Paint(ByVal sender As Object, ByVal e As Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         Dim g As System.Drawing.Graphics = e.Graphics
         Dim bc As Drawing.Color
         Dim fsize As System.Drawing.SizeF
 
-        Select Case hover
+        Select Case currentState
             Case state.default
                 ' The state colours are written to the base properties, not through the overrides
                 ' above. This way the stored normal colours in c and fc stay intact for the next
@@ -200,7 +200,7 @@ End Enum
     End Sub
 
     Private Sub flatbutton_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseEnter
-        hover = state.hover
+        currentState = state.hover
         ' This paints at once through a new Graphics and passes Nothing as the clip rectangle. The
         ' Paint handler must therefore never read e.ClipRectangle.
         Using g As System.Drawing.Graphics = Me.CreateGraphics
@@ -209,7 +209,7 @@ End Enum
     End Sub
 
     Private Sub flatbutton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseLeave
-        hover = state.default
+        currentState = state.default
         ' Leave and up events can arrive during or after disposal, for example from a click that
         ' closes the form. Painting is skipped then, and meDisposed covers the time after
         ' Disposing has finished.
@@ -221,7 +221,7 @@ End Enum
     End Sub
 
     Private Sub flatbutton_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
-        hover = state.down
+        currentState = state.down
         Using g As System.Drawing.Graphics = Me.CreateGraphics
             Me.InvokePaint(Me, New System.Windows.Forms.PaintEventArgs(g, Nothing))
         End Using
@@ -230,7 +230,7 @@ End Enum
     Private Sub flatbutton_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseUp
         ' On release the state goes back to default, not hover, even with the pointer still over
         ' the control. Hover returns only on the next MouseEnter.
-        hover = state.default
+        currentState = state.default
         If Not Me.Disposing AndAlso Not Me.meDisposed Then
             Using g As System.Drawing.Graphics = Me.CreateGraphics
                 Me.InvokePaint(Me, New System.Windows.Forms.PaintEventArgs(g, Nothing))
@@ -278,7 +278,7 @@ Public Class LabelzBorder
         End Set
     End Property
 
-    Private Sub PanelzBorder_Paint(ByVal sender As Object, ByVal e As Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+    Private Sub LabelzBorder_Paint(ByVal sender As Object, ByVal e As Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         If Me.BorderStyle = Windows.Forms.BorderStyle.FixedSingle Then
             Using p As New System.Drawing.Pen(Me.bc)
                 e.Graphics.DrawRectangle(p, New System.Drawing.Rectangle(0, 0, Me.Width - 1, Me.Height - 1))

@@ -34,7 +34,7 @@ Partial Public Class frmMain
 
     Dim tr As New Threading.Thread(AddressOf WatekAktualizacji)
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The tray icon is added as the last image in the list. AnimTimer_Tick shows it as the
         ' resting icon once an update finishes.
         ImageList1.Images.Add(Me.NotifyIcon1.Icon)
@@ -89,10 +89,10 @@ Partial Public Class frmMain
         Process.Start(href)
     End Sub
 
-    Private Sub Label1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TytulProgramu.MouseDown
+    Private Sub TytulProgramu_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TytulProgramu.MouseDown
         mp = New System.Drawing.Point(e.X, e.Y)
     End Sub
-    Private Sub Label1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TytulProgramu.MouseMove
+    Private Sub TytulProgramu_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TytulProgramu.MouseMove
         If e.Button = MouseButtons.Left Then
             ' The window moves by the mouse offset from the point grabbed in MouseDown. The new
             ' position is stored at once, so it is saved on close.
@@ -236,20 +236,20 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub Timerodthread_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timerodthread.Tick
-        Static CV As Integer
+        Static ticks As Integer
         Dim r As New Random
-        CV += 1
+        ticks += 1
 
         ' The timer ticks once a second, so the interval in minutes times 60 gives the tick count.
         ' r.Next(0, 2) adds 0 or 1 tick. Example: an interval of 15 gives 900 or 901.
-        If CV >= configListy("channels:actualizeinterval") * 60 + r.Next(0, 2) Then
+        If ticks >= configListy("channels:actualizeinterval") * 60 + r.Next(0, 2) Then
             Try
                 ' A run starts only when no update is in progress. A stopped thread cannot be
-                ' restarted, so a new one is made. CV resets only when a run starts, so a busy
+                ' restarted, so a new one is made. ticks resets only when a run starts, so a busy
                 ' thread is checked again on every tick.
                 If Not tr.IsAlive Then
                     If (tr.ThreadState And Threading.ThreadState.Stopped) = Threading.ThreadState.Stopped Then tr = New Threading.Thread(AddressOf WatekAktualizacji)
-                    CV = 0
+                    ticks = 0
                     tr.IsBackground = True
                     tr.Start()
                     Me.AnimTimer.Start()

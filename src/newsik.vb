@@ -2,7 +2,7 @@ Option Explicit On
 
 Public Class newsik
 
-    Private Sub Label2_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles desc.TextChanged
+    Private Sub desc_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles desc.TextChanged
         Dim s As String = DirectCast(sender, Control).Text
 
         ' The text is measured at the label's width with unlimited height, so the result is the
@@ -137,15 +137,15 @@ Public Class newsik
         Me.Opacity = 0
 
         Me.Show()
-        Dim iss, iss2, iss3 As Single
+        Dim percent, finalPercent, stepPercent As Single
 
-        iss = 0
-        iss2 = _Shared.configListy("common:newswindow:semitransparence")
-        iss3 = Int(_Shared.configListy("common:newswindow:semitransparence") / 20)
+        percent = 0
+        finalPercent = _Shared.configListy("common:newswindow:semitransparence")
+        stepPercent = Int(_Shared.configListy("common:newswindow:semitransparence") / 20)
         ' The fade takes about 20 steps of 30 ms, with DoEvents keeping the window repainting. For
         ' example, a value of 80 gives a step of 4, so opacity runs 0, 0.04 … 0.80.
-        For iss = iss To iss2 Step Math.Max(iss3, 1)
-            Me.Opacity = CType(iss * (1 / 100), Double)
+        For percent = percent To finalPercent Step Math.Max(stepPercent, 1)
+            Me.Opacity = CType(percent * (1 / 100), Double)
             Application.DoEvents()
             System.Threading.Thread.Sleep(30)
         Next
