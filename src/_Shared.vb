@@ -227,7 +227,6 @@ Module _Shared
         If Not Kanaly.ContainsKey(loc) Then
             Kanaly.Add(loc, doc)
         Else
-            Dim wut As New System.Text.ASCIIEncoding
             Dim s1 As String = GetChanFromDoc(Kanaly(loc)).InnerXml
             Dim s2 As String = chan.InnerXml
             Dim byte1 As Byte() = System.Text.Encoding.Convert(System.Text.Encoding.Unicode, System.Text.Encoding.GetEncoding("iso-8859-2"), System.Text.Encoding.Unicode.GetBytes(s1))
@@ -356,7 +355,6 @@ Module _Shared
         Dim tr As String
         Dim Codedcontent As String
         Dim Counter As Int16
-        Dim appname As String = System.Reflection.Assembly.GetExecutingAssembly().GetName().Name.ToString()
 
         If Not image.InnerXml = "" Then
             Dim imgheight, imglink, imgdesc, imgtitle As String

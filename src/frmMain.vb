@@ -85,7 +85,6 @@ Partial Public Class frmMain
 
 
     Public Sub OpenLoc(ByVal href As String)
-        Dim tmp As New Process
         Process.Start(href)
     End Sub
 
@@ -343,7 +342,7 @@ Partial Public Class frmMain
             For Each itm As String() In DoAktualizacji
                 If itm(4) = "0" Then
                     ' Field 4 is set to "1" so each item pops up only once across later runs.
-                    DoAktualizacji.Item(DoAktualizacji.IndexOf(itm))(4) = "1"
+                    itm(4) = "1"
                     Dim mojnewsik As newsik
                     mojnewsik = New newsik(itm(0), itm(1), itm(2), itm(3))
                     mojnewsik.Show()

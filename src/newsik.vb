@@ -8,7 +8,6 @@ Public Class newsik
         ' The text is measured at the label's width with unlimited height, so the result is the
         ' wrapped text height. The window then ends 5 pixels below desc.
         Dim g As Drawing.Graphics = Me.desc.CreateGraphics
-        Dim si As Drawing.SizeF
 
         'ustawienie wysokoœci kontrolki
         Dim sf As New Drawing.StringFormat(Drawing.StringFormatFlags.DisplayFormatControl)
@@ -90,7 +89,6 @@ Public Class newsik
     End Sub
 
     Private Sub tit_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles tit.LinkClicked
-        Dim proc As New Process
         Dim link As String = Convert.ToString(Me.tit.Tag)
         ' Only http and https links are opened. The window closes whether or not a link was
         ' opened.
@@ -139,13 +137,12 @@ Public Class newsik
         Me.Show()
         Dim percent, finalPercent, stepPercent As Single
 
-        percent = 0
         finalPercent = _Shared.configListy("common:newswindow:semitransparence")
         stepPercent = Int(_Shared.configListy("common:newswindow:semitransparence") / 20)
         ' The fade takes about 20 steps of 30 ms, with DoEvents keeping the window repainting. For
         ' example, a value of 80 gives a step of 4, so opacity runs 0, 0.04 … 0.80.
-        For percent = percent To finalPercent Step Math.Max(stepPercent, 1)
-            Me.Opacity = CType(percent * (1 / 100), Double)
+        For percent = 0 To finalPercent Step Math.Max(stepPercent, 1)
+            Me.Opacity = percent * (1 / 100)
             Application.DoEvents()
             System.Threading.Thread.Sleep(30)
         Next
