@@ -9,17 +9,17 @@ Public Class newsik
         ' wrapped text height. The window then ends 5 pixels below desc.
         Dim g As Drawing.Graphics = Me.desc.CreateGraphics
 
-        'ustawienie wysokoœci kontrolki
+        'ustawienie wysokości kontrolki
         Dim sf As New Drawing.StringFormat(Drawing.StringFormatFlags.DisplayFormatControl)
         desc.Height = CType(g.MeasureString(s, desc.Font, New Drawing.SizeF(desc.Width, Single.MaxValue), _
             sf).Height, Integer)
         g.Dispose() : sf.Dispose()
 
-        'zmiana wysokoœci okna
+        'zmiana wysokości okna
         Me.Height = desc.Top + desc.Height + 5
     End Sub
 
-    'funkcja zamykaj¹ca okienko
+    'funkcja zamykająca okienko
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
         'close
         Me.Dispose()
@@ -33,7 +33,7 @@ Public Class newsik
         Dim g As Drawing.Graphics = CType(sender, Control).CreateGraphics
         Dim si As Drawing.SizeF
 
-        'ustawienie wysokoœci kontrolki
+        'ustawienie wysokości kontrolki
         Dim sf As New Drawing.StringFormat(Drawing.StringFormatFlags.DisplayFormatControl)
         si = g.MeasureString(s, CType(sender, Control).Font, New Drawing.SizeF(CType(sender, Control).Width, Single.MaxValue), _
             sf)
@@ -42,7 +42,7 @@ Public Class newsik
         ' top 24 and height 30 give desc.Top = 59.
         CType(sender, Control).Height = CType(si.Height(), Integer)
         Me.desc.Top = CType(sender, Control).Top + CType(sender, Control).Height + 5
-        'zmiana wysokoœci okna 
+        'zmiana wysokości okna 
         Me.Height = Me.desc.Top + Me.desc.Height + 5
 
     End Sub
@@ -128,7 +128,7 @@ Public Class newsik
     End Sub
 
     Private Sub newsik_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        'ustaw pozycjê
+        'ustaw pozycję
         Me.Location = New System.Drawing.Point(Windows.Forms.Screen.PrimaryScreen.WorkingArea.Right - Me.Width - 5, Windows.Forms.Screen.PrimaryScreen.WorkingArea.Bottom - Me.Height - 5)
 
         Me.TopMost = _Shared.configListy("common:newswindow:alwaysontop")
