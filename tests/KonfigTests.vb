@@ -78,11 +78,7 @@ Public Class KonfigTests
         Konfiguracja("")
         Dim frm As frmMain = Uruchom()
         Dim skrot As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Startup), "Smerfetka.lnk")
-        Konfiguruj(frm, Sub(k)
-                            Console.WriteLine("DBG in " & Environment.CurrentDirectory & " " & k.chkAutostart.Checked)
-                            k.chkAutostart.Checked = True
-                        End Sub, "btnOK")
-        Console.WriteLine("DBG after " & String.Join(",", IO.Directory.GetFiles(".")))
+        Konfiguruj(frm, Sub(k) k.chkAutostart.Checked = True, "btnOK")
         Assert.Contains("TargetPath=" & Application.ExecutablePath, IO.File.ReadAllText(skrot))
         WOknie("konfig", Sub(k)
                              DirectCast(k, konfig).chkAutostart.Checked = False
